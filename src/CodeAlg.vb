@@ -12,12 +12,12 @@ Partial Module CodeAlg
     Public Property Окно20Кнопка10 As runB
     Public Property Окно30Окно30 As runF
     Public Property Окно30Текстовый_документ10 As runRT
-    Public Property Окно30Новости0 As runTm
-    Public Property Окно30Музыка0 As runTm
-    Public Property Окно30Видео0 As runTm
-    Public Property Окно30Чат0 As runTm
-    Public Property Окно40Окно40 As runF
     Public Property _Полезные_объекты0_Полезные_объекты0 As runF
+    Public Property Окно30ТекстНовостей0 As runT
+    Public Property Окно30ГалочкаНовости0 As runCB
+    Public Property Окно30ГалочкаСообщение0 As runCB
+    Public Property Окно30ГалочкаВидео0 As runCB
+    Public Property Окно30ГалочкаМузыки0 As runCB
 
     ''' <summary>
     ''' When the disposed form is marked as the main form, the whole application exits. Any other
