@@ -73,7 +73,7 @@ Public Class WebBrowser
             body = Regex.Replace(body, "[ \t\r]*\n\s*", vbCrLf).Trim()
             Controls.Add(New Label With {.Text = body, .AutoSize = True, .MaximumSize = New Size(Math.Max(Width - 30, 200), 0)})
             For Each m As Match In Regex.Matches(value, "<a\s([^>]*)>(.*?)</a>", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
-                Dim href = Regex.Match(m.Groups(1).Value, "href\s*=\s*[""']?([^""'\s>]+)", RegexOptions.IgnoreCase).Groups(1).Value
+                Dim href = Net.WebUtility.HtmlDecode(Regex.Match(m.Groups(1).Value, "href\s*=\s*[""']?([^""'\s>]+)", RegexOptions.IgnoreCase).Groups(1).Value)
                 If href = "" Then Continue For
                 Dim address = If(Url Is Nothing, href, New Uri(Url, href).ToString())
                 Dim blank = Regex.IsMatch(m.Groups(1).Value, "target\s*=\s*[""']?_blank", RegexOptions.IgnoreCase)
