@@ -22,10 +22,6 @@ Public MustInherit Class ProgramTest
         target.GetType().GetMethod(method, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public, Nothing, {e.GetType()}, Nothing).Invoke(target, {e})
     End Sub
 
-    Protected Function TableRow(ByVal row As Integer) As String
-        Return IO.File.ReadAllLines(Table)(row)
-    End Function
-
     Public Sub Dispose() Implements IDisposable.Dispose
         IO.File.WriteAllText(Table, saved)
         For Each f In RunProj.UniqNames.Values.OfType(Of runF)()

@@ -35,7 +35,7 @@ Public Class SettingsTests
             Assert.False(Key(box, "7"c))
             Assert.False(Key(box, ChrW(8)))
             box.Props.Text = CStr(10 + row)
-            Assert.Equal(CStr(10 + row), TableRow(row).Split(vbTab)(1))
+            Assert.Equal(CStr(10 + row), IO.File.ReadAllLines(Table)(row).Split(vbTab)(1))
         Next
         Assert.False(Key(Obj("Окно4.Текст1"), "a"c))
     End Sub
