@@ -54,7 +54,7 @@ Partial Module CodeAlg
             peremens.RunProj.GetObjFromUniqName("Окно2.Музыка").Props.Refreshpage("полностью")
             ' The comparison result becomes a string before returnBoolean reads it. Nothing here
             ' updates Память1, so once the page differs, the window is shown again on every tick.
-            If peremens.returnBoolean(CStr(peremens.RunProj.GetObjFromUniqName("Окно2.Память1").Props.Value <> peremens.RunProj.GetObjFromUniqName("Окно2.Музыка").Props.Documenttext)) Then
+            If peremens.returnBoolean(peremens.RunProj.GetObjFromUniqName("Окно2.Память1").Props.Value <> peremens.RunProj.GetObjFromUniqName("Окно2.Музыка").Props.Documenttext) Then
                 peremens.RunProj.GetObjFromUniqName("Окно2.Окно2").Props.Visible = "Да"
                 peremens.RunProj.GetObjFromUniqName("Окно2.Надпись1").Props.Text = "Новый материал!!!"
             End If
@@ -66,7 +66,7 @@ Partial Module CodeAlg
         Dim ПСобытие As PropertysSobyt = New PropertysSobyt(Окно30Музыка0.MyObj, e, Nothing, "Тикнул")
             '<Protected_CODE>
             peremens.RunProj.GetObjFromUniqName("Окно2.Музыка").Props.Refreshpage("полностью")
-            If peremens.returnBoolean(CStr(peremens.RunProj.GetObjFromUniqName("Окно2.Память1").Props.Value <> peremens.RunProj.GetObjFromUniqName("Окно2.Музыка").Props.Documenttext)) Then
+            If peremens.returnBoolean(peremens.RunProj.GetObjFromUniqName("Окно2.Память1").Props.Value <> peremens.RunProj.GetObjFromUniqName("Окно2.Музыка").Props.Documenttext) Then
                 peremens.RunProj.GetObjFromUniqName("Окно2.Окно2").Props.Visible = "Да"
                 peremens.RunProj.GetObjFromUniqName("Окно2.Надпись1").Props.Text = "Новая музыка!!!"
             End If
@@ -78,7 +78,7 @@ Partial Module CodeAlg
         Dim ПСобытие As PropertysSobyt = New PropertysSobyt(Окно30Видео0.MyObj, e, Nothing, "Тикнул")
             '<Protected_CODE>
             peremens.RunProj.GetObjFromUniqName("Окно2.Музыка").Props.Refreshpage("полностью")
-            If peremens.returnBoolean(CStr(peremens.RunProj.GetObjFromUniqName("Окно2.Память1").Props.Value <> peremens.RunProj.GetObjFromUniqName("Окно2.Музыка").Props.Documenttext)) Then
+            If peremens.returnBoolean(peremens.RunProj.GetObjFromUniqName("Окно2.Память1").Props.Value <> peremens.RunProj.GetObjFromUniqName("Окно2.Музыка").Props.Documenttext) Then
                 peremens.RunProj.GetObjFromUniqName("Окно2.Окно2").Props.Visible = "Да"
                 peremens.RunProj.GetObjFromUniqName("Окно2.Надпись1").Props.Text = "Новое видео!!!"
             End If
@@ -90,7 +90,7 @@ Partial Module CodeAlg
         Dim ПСобытие As PropertysSobyt = New PropertysSobyt(Окно30Чат0.MyObj, e, Nothing, "Тикнул")
             '<Protected_CODE>
             peremens.RunProj.GetObjFromUniqName("Окно2.Музыка").Props.Refreshpage("полностью")
-            If peremens.returnBoolean(CStr(peremens.RunProj.GetObjFromUniqName("Окно2.Память1").Props.Value <> peremens.RunProj.GetObjFromUniqName("Окно2.Музыка").Props.Documenttext)) Then
+            If peremens.returnBoolean(peremens.RunProj.GetObjFromUniqName("Окно2.Память1").Props.Value <> peremens.RunProj.GetObjFromUniqName("Окно2.Музыка").Props.Documenttext) Then
                 peremens.RunProj.GetObjFromUniqName("Окно2.Окно2").Props.Visible = "Да"
                 peremens.RunProj.GetObjFromUniqName("Окно2.Надпись1").Props.Text = "Новое сообщение в чате!!!"
             End If
@@ -101,7 +101,7 @@ Partial Module CodeAlg
        If peremens.RunProj.isINITIALIZATED Then Exit Sub
         Dim ПСобытие As PropertysSobyt = New PropertysSobyt(Окно40Окно40.MyObj, e, Nothing, "Создание")
             '<Protected_CODE>
-            If peremens.returnBoolean(CStr(UCase(peremens.RunProj.GetObjFromUniqName("Окно1.ПамятьФамилия").Props.Value) = UCase(""))) Then
+            If peremens.returnBoolean(UCase(peremens.RunProj.GetObjFromUniqName("Окно1.ПамятьФамилия").Props.Value) = UCase("")) Then
                 peremens.RunProj.GetObjFromUniqName("Окно4.Окно4").Props.Visible = "Да"
             Else
                 peremens.RunProj.GetObjFromUniqName("Окно4.Окно4").Props.Close()
