@@ -8,14 +8,11 @@ Public MustInherit Class ProgramTest
     Implements IDisposable
     Protected Shared ReadOnly Table As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "baza", "config.mivorix")
     Private ReadOnly saved As String = IO.File.ReadAllText(Table)
+    Protected Shared ReadOnly Boxes As String() = {"Окно3.ТекстНовостей", "Окно3.ТекстСообщ", "Окно3.ТекстВидео", "Окно3.ТекстМуз"}
 
     Protected Sub Start()
         Zapusk.Sozdat()
     End Sub
-
-    Protected Function Obj(ByVal name As String) As Object
-        Return GetObjFromUniqName(name)
-    End Function
 
     ''' <summary>Raises an event the way the control itself does, through its protected On… method.</summary>
     Protected Shared Sub Raise(ByVal target As Object, ByVal method As String, ByVal e As EventArgs)

@@ -9,23 +9,23 @@ Public Class StartTests
                           "Окно3.Окно3", "Окно3.ГалочкаНовости", "Окно3.ГалочкаСообщение", "Окно3.ГалочкаВидео", "Окно3.ГалочкаМузыки", "Окно3.ТекстНовостей", "Окно3.ТекстСообщ",
                           "Окно3.ТекстВидео", "Окно3.ТекстМуз", "Окно3.Текстовый документ1", "Окно3.Новости", "Окно3.Чат", "Окно3.Видео", "Окно3.Музыка", "Окно3.Таблица1",
                           "Окно4.Окно4", "Окно4.Текст1", "Окно4.Текст2", "Окно4.Текст3", "Окно4.Кнопка1", "Полезные объекты.Полезные объекты"}
-            Assert.NotNull(Obj(name))
+            Assert.NotNull(GetObjFromUniqName(name))
         Next
         Assert.False(RunProj.isINITIALIZATED)
-        For Each name In {"Окно3.ТекстНовостей", "Окно3.ТекстСообщ", "Окно3.ТекстВидео", "Окно3.ТекстМуз"}
-            Assert.Equal("5", Obj(name).Props.Text)
+        For Each name In Boxes
+            Assert.Equal("5", GetObjFromUniqName(name).Props.Text)
         Next
-        Assert.Equal("", Obj("Окно1.ПамятьФамилия").Props.Value)
-        Assert.True(Obj("Окно1.Окно1").Visible)
-        Assert.False(Obj("Окно1.Окно1").Enabled)
-        Assert.True(Obj("Окно4.Окно4").Visible)
-        Assert.Equal("Портал: новости", Obj("Окно1.Браузер1").Props.Documenttitle)
+        Assert.Equal("", GetObjFromUniqName("Окно1.ПамятьФамилия").Props.Value)
+        Assert.True(GetObjFromUniqName("Окно1.Окно1").Visible)
+        Assert.False(GetObjFromUniqName("Окно1.Окно1").Enabled)
+        Assert.True(GetObjFromUniqName("Окно4.Окно4").Visible)
+        Assert.Equal("Портал: новости", GetObjFromUniqName("Окно1.Браузер1").Props.Documenttitle)
     End Sub
 
     <Fact>
     Public Sub ClosingTheMainWindowHidesItToTheTrayAndADoubleClickBringsItBack()
         Start()
-        Dim okno As runF = Obj("Окно1.Окно1")
+        Dim okno As runF = GetObjFromUniqName("Окно1.Окно1")
         okno.Props.Enabled = "Да"
         okno.Close()
         Assert.False(okno.IsDisposed)
@@ -39,18 +39,18 @@ Public Class StartTests
     <Fact>
     Public Sub OtherWindowsOnlyHideAndADisposedMainWindowExits()
         Start()
-        Obj("Окно2.Окно2").Props.Visible = "Да"
-        Obj("Окно2.Кнопка1").PerformClick()
-        Assert.False(Obj("Окно2.Окно2").Visible)
-        Assert.False(Obj("Окно2.Окно2").IsDisposed)
-        Obj("Окно4.Окно4").Close()
-        Assert.False(Obj("Окно4.Окно4").Visible)
-        Assert.False(Obj("Окно4.Окно4").IsDisposed)
+        GetObjFromUniqName("Окно2.Окно2").Props.Visible = "Да"
+        GetObjFromUniqName("Окно2.Кнопка1").PerformClick()
+        Assert.False(GetObjFromUniqName("Окно2.Окно2").Visible)
+        Assert.False(GetObjFromUniqName("Окно2.Окно2").IsDisposed)
+        GetObjFromUniqName("Окно4.Окно4").Close()
+        Assert.False(GetObjFromUniqName("Окно4.Окно4").Visible)
+        Assert.False(GetObjFromUniqName("Окно4.Окно4").IsDisposed)
         Assert.False(proj.isCLOSING)
 
-        Obj("Окно1.Окно1").Props.ForbidClose = "Нет"
-        Obj("Окно1.Окно1").Dispose()
+        GetObjFromUniqName("Окно1.Окно1").Props.ForbidClose = "Нет"
+        GetObjFromUniqName("Окно1.Окно1").Dispose()
         Assert.True(proj.isCLOSING)
-        Assert.True(Obj("Окно4.Окно4").IsDisposed)
+        Assert.True(GetObjFromUniqName("Окно4.Окно4").IsDisposed)
     End Sub
 End Class
